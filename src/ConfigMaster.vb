@@ -32,9 +32,9 @@ Public Class ConfigMaster
             'check for a title first
             If TitleT.Text > "" Then
                 sb.Append(TitleT.Text & ":")
-                sb.Append(modeL.SelectedItem.ToString & ":") 'either DSO or LSA
                 v = TimeL.SelectedItem.ToString
                 sb.Append(v.Replace("µ", "u") & ":") 'timescale choice
+                sb.Append(modeL.SelectedItem.ToString & ":") 'either DSO or LSA
             End If
 
             'then add longs
@@ -145,15 +145,15 @@ Public Class ConfigMaster
 
             Dim s() As String = Split(cfgT.Text, ":")
 
-            ' Four or more colon parts mean a title, mode and timescale header, and only the
+            ' Four or more colon parts mean a title, timescale and mode header, and only the
             ' fourth part holds the variables.
             If UBound(s) > 2 Then
                 'there are more than 2 options since there is some "code" in front
                 TitleT.Text = s(0)
-                sett(s(2))
+                sett(s(1))
                 modeL.SelectedIndex = 0
-                ' Mode defaults to DSO unless the second part is lsa in any letter case.
-                If s(1).ToLower = "lsa" Then modeL.SelectedIndex = 1
+                ' Mode defaults to DSO unless the third part is lsa in any letter case.
+                If s(2).ToLower = "lsa" Then modeL.SelectedIndex = 1
                 s = Split(s(3), ",")
 
             Else

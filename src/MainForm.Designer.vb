@@ -103,7 +103,7 @@ Partial Class MainForm
         Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
         Me.dchP = New System.Windows.Forms.Panel()
-        Me.SConnectB = New System.Windows.Forms.RadioButton()
+        Me.SConnectB = New System.Windows.Forms.CheckBox()
         Me.SUploadB = New System.Windows.Forms.Button()
         Me.S4 = New System.Windows.Forms.GroupBox()
         Me.TimeL = New System.Windows.Forms.ComboBox()
@@ -1344,7 +1344,7 @@ Partial Class MainForm
     Friend WithEvents S3 As System.Windows.Forms.GroupBox
     Friend WithEvents StartIOatLaunch As System.Windows.Forms.Timer
     Friend WithEvents SUploadB As System.Windows.Forms.Button
-    Friend WithEvents SConnectB As System.Windows.Forms.RadioButton
+    Friend WithEvents SConnectB As System.Windows.Forms.CheckBox
     Friend WithEvents UploadFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TimeScroll As System.Windows.Forms.HScrollBar
     Friend WithEvents HelpStatus As System.Windows.Forms.ToolStripStatusLabel

@@ -43,8 +43,8 @@ Public Class MainForm
         SplitContainer1.SplitterDistance = S3.Right + 5
         Me.Width = SplitContainer1.SplitterDistance + gr.dx + 113 'size based on graph
         doSettings()
-        ' Must be set before the threads start, because PicRedraw draws on Pic and calls gr.graph
-        ' off the UI thread.
+        ' Must be set before the threads start, because they and the connection's threads change
+        ' controls off the UI thread.
         Control.CheckForIllegalCrossThreadCalls = False
         PicRedrawThread = New Thread(AddressOf PicRedraw)
         PicRedrawThread.Priority = ThreadPriority.BelowNormal
@@ -452,12 +452,16 @@ Public Class MainForm
     ''' </summary>
     Private Sub PicRedraw()
         While (running)
-            If gImage Is Nothing Then
-                Image = New Bitmap(Pic.Width, gr.ph)
-                gImage = Graphics.FromImage(Image)
-            End If
-            gr.graph(gImage)
-            Pic.CreateGraphics().DrawImageUnscaled(Image, 0, 0)
+            ' The drawing itself runs on the UI thread: under Mono, text drawn from two threads at
+            ' once can crash the process.
+            Pic.Invoke(Sub()
+                           If gImage Is Nothing Then
+                               Image = New Bitmap(Pic.Width, gr.ph)
+                               gImage = Graphics.FromImage(Image)
+                           End If
+                           gr.graph(gImage)
+                           Pic.CreateGraphics().DrawImageUnscaled(Image, 0, 0)
+                       End Sub)
             Threading.Thread.Sleep(20)
         End While
     End Sub

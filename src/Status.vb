@@ -17,6 +17,12 @@ Public Class Status
     End Sub
 
     Sub add(ByVal tmsg As String, ByVal pinc As Integer)
+        ' Under Mono a control drawn from two threads at once can crash the process, so a line
+        ' from the task's thread is handed to the dialog's own thread.
+        If InvokeRequired Then
+            Invoke(New Action(Of String, Integer)(AddressOf add), tmsg, pinc)
+            Return
+        End If
         Msg.Text += tmsg
         ' Clamp so Value never exceeds Maximum, which would throw; with Value 90, Maximum 100 and
         ' pinc 20 the bar shows 100.

@@ -581,10 +581,10 @@ Partial Public Class Channels
             If String.IsNullOrEmpty(cfg) Then
                 ' Used when the file carries no stored config. For 2 channels at 44100, Baud is
                 ' 1764000 and Packet is 8.
-                cfg = String.Format("Title={0};Viewing=0;Editing=0|Channels={1};Baud={2};Packet={3};EndTime=0;Timescale=1;", _
+                cfg = String.Format("Title={0};LSA=False;Viewing=0;Editing=0;|Channels={1};Baud={2};Packet={3};EndTime=0;Timescale=1;", _
                                      fileName, nchan, tFile.SamplingFrequency * nchan * 20, nchan * 4)
                 For i = 1 To nchan
-                    cfg += String.Format("{0}=ch{1}=0=50=False=False=1;", i, i)
+                    cfg += String.Format("{0}=ch{1}=0=50=False=False={2};", i, i, (i - 1) * 4)
                 Next
             End If
             mf.processFileCfg(cfg)
@@ -1209,7 +1209,7 @@ Partial Public Class Channels
         Dim i As Integer
         ' View and edit entries both count from 0, so keys repeat. processFileCfg goes only by
         ' position.
-        b.AppendFormat("Title={0};Viewing={1};Editing={2};", gr.title, numView, numEdit)
+        b.AppendFormat("Title={0};LSA={3};Viewing={1};Editing={2};", gr.title, numView, numEdit, gr.LSA)
         For i = 0 To numView - 1
             b.AppendFormat("{0}={1};", i, viewIdx(i))
         Next

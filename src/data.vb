@@ -243,7 +243,7 @@ Public Class data
             If isbyte(h) Then
                 For I = 0 To tsteps - 1
                     mbidx = (mbidx + binc) Mod cPacketMax
-                    gr.forx(m, I) = vals(mbidx \ cConv * packetLen + bOffset(h))
+                    gr.forx(m, I) = vals((mbidx \ cConv) * packetLen + bOffset(h))
                 Next I
             ElseIf isframe(h) Then
                 ' dist is frames per pixel. The loop starts one full screen back and walks toward
@@ -263,7 +263,7 @@ Public Class data
             Else
                 For I = 0 To tsteps - 1
                     mbidx = (mbidx + binc) Mod cPacketMax
-                    Bptr = mbidx \ cConv * packetLen + bOffset(h)
+                    Bptr = (mbidx \ cConv) * packetLen + bOffset(h)
                     gr.forx(m, I) = BitConverter.ToInt32(vals, Bptr)
                 Next I
             End If
@@ -374,7 +374,7 @@ Public Class data
                     Case 3
                         cPacketMid = Val(a(1))
                     Case 4
-                        mf.setTimeScale(Val(a(1)))
+                        mf.setTimeScale(CSng(Val(a(1))))
                     Case Else
                         x = i - 5
                         name(x) = a(1)

@@ -79,6 +79,40 @@ Public Class Graph
         takePic = False
         Return bmap
     End Function
+    ''' <summary>
+    ''' Lays the graph out in a picture of width by height: the plot of numpts (w) samples from lt
+    ''' to rt and top to bot, the legend's text at lx and its buttons at dx, the legends from tl
+    ''' down, the trace grid (segments 0-19: 10 time by 8 value divisions) and the bit grid
+    ''' (segments 20-28: 8 nibble lanes of the 32 bit lanes doLSA draws).
+    ''' </summary>
+    Sub resize(ByVal width As Integer, ByVal height As Integer)
+        pw = width
+        ph = Math.Max(height, 100)
+        lt = 5
+        top = 25
+        bot = ph - 8
+        h = bot - top
+        numpts = Math.Max(50, Math.Min(500, pw - lt - 225))
+        rt = lt + numpts
+        w = numpts
+        lx = rt + 30
+        dx = lx + 110
+        tl = 75
+        For s As Integer = 0 To 10
+            grid(s * 2) = New Point(lt + s * numpts \ 10, top)
+            grid(s * 2 + 1) = New Point(lt + s * numpts \ 10, bot)
+        Next
+        For s As Integer = 0 To 8
+            grid(22 + s * 2) = New Point(lt, top + s * h \ 8)
+            grid(23 + s * 2) = New Point(rt, top + s * h \ 8)
+            ' Bit lane j runs from top + (2j - 1) * h / 64 to top + 2j * h / 64, so each line
+            ' lies between the fourth lane of one nibble and the first of the next.
+            grid(40 + s * 2) = New Point(lt, top + (16 * s - 3) * h \ 128)
+            grid(41 + s * 2) = New Point(rt, top + (16 * s - 3) * h \ 128)
+        Next
+        doTxtTop()
+        d.changeScale()
+    End Sub
     Sub doTxtTop()
         If dch.numView = 0 Then Exit Sub
         Dim lim, i As Integer

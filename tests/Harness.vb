@@ -1,0 +1,121 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the program's main window on one UI thread for all tests, answers its modal dialogs
+''' and starts the board stand-in at /dev/ttyUSB0, where the port setting Auto finds it.
+''' </summary>
+Public Module Harness
+    Dim uiThread As Thread
+    Dim board As Process
+    Public Root As String = FindRoot()
+
+    Private Function FindRoot() As String
+        Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+        While Not Directory.Exists(Path.Combine(dir, "stubs"))
+            dir = Path.GetDirectoryName(dir.TrimEnd("/"c))
+        End While
+        Return dir
+    End Function
+
+    ''' <summary>Runs action on the main window's thread, starting the window the first time.</summary>
+    Public Sub OnUI(ByVal action As Action)
+        If uiThread Is Nothing Then
+            Dim shown As New ManualResetEvent(False)
+            uiThread = New Thread(Sub()
+                                      My.Settings.showgs = False
+                                      My.Settings.connectLaunchC = False
+                                      Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
+                                      AddHandler Application.ThreadException, Sub(s, e) Tracer(e.Exception.ToString, 1)
+                                      Dim f As New MainForm
+                                      AddHandler f.Shown, Sub() shown.Set()
+                                      Application.Run(f)
+                                  End Sub)
+            uiThread.SetApartmentState(ApartmentState.STA)
+            uiThread.IsBackground = True
+            uiThread.Start()
+            shown.WaitOne(30000)
+        End If
+        Dim failure As Exception = Nothing
+        mf.Invoke(Sub()
+                      Try
+                          action()
+                      Catch ex As Exception
+                          failure = ex
+                      End Try
+                  End Sub)
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    ''' <summary>
+    ''' Runs action on the UI thread and hands each modal dialog it opens to answer, with the
+    ''' dialog's text; answer closes it. Returns the texts of the dialogs seen.
+    ''' </summary>
+    Public Function WithDialogs(ByVal action As Action, Optional ByVal answer As Action(Of Form, String) = Nothing) As List(Of String)
+        Dim seen As New List(Of String)
+        Dim handled As New HashSet(Of Form)
+        OnUI(Sub()
+                 Dim t As New Windows.Forms.Timer With {.Interval = 100}
+                 AddHandler t.Tick, Sub()
+                                        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                            If f Is mf OrElse Not f.Visible OrElse handled.Contains(f) Then Continue For
+                                            If TypeOf f Is Status AndAlso Not CType(f, Status).okB.Enabled Then Continue For
+                                            handled.Add(f)
+                                            Dim text As String = DialogText(f)
+                                            seen.Add(text)
+                                            If answer Is Nothing Then f.Close() Else answer(f, text)
+                                        Next
+                                    End Sub
+                 t.Start()
+                 Try
+                     action()
+                 Finally
+                     t.Dispose()
+                 End Try
+             End Sub)
+        Return seen
+    End Function
+
+    Private Function DialogText(ByVal f As Form) As String
+        If TypeOf f Is Status Then Return CType(f, Status).Msg.Text
+        Dim field As FieldInfo = f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+        If field IsNot Nothing Then Return CStr(field.GetValue(f))
+        Return f.Text
+    End Function
+
+    ''' <summary>Starts the board stand-in announcing cfg, in place of one already running.</summary>
+    Public Sub StartBoard(ByVal cfg As String)
+        StopBoard()
+        File.Delete("/dev/ttyUSB0")
+        Dim exe As String = Path.Combine(Root, "stubs/board/bin/Release/net48/board.exe")
+        board = Process.Start(New ProcessStartInfo("socat", String.Format("pty,raw,echo=0,link=/dev/ttyUSB0 ""EXEC:mono {0} '{1}'""", exe, cfg)) With {.UseShellExecute = False})
+        For i As Integer = 1 To 50
+            If File.Exists("/dev/ttyUSB0") Then Exit For
+            Thread.Sleep(100)
+        Next
+        Thread.Sleep(500)
+    End Sub
+
+    Public Sub StopBoard()
+        If board Is Nothing Then Return
+        board.Kill()
+        board.WaitForExit()
+        board = Nothing
+        File.Delete("/dev/ttyUSB0")
+        Thread.Sleep(300)
+    End Sub
+
+    ''' <summary>Waits up to ten seconds, pumping the UI thread, until test is true.</summary>
+    Public Function WaitFor(ByVal test As Func(Of Boolean)) As Boolean
+        For i As Integer = 1 To 100
+            Dim ok As Boolean
+            OnUI(Sub() ok = test())
+            If ok Then Return True
+            Thread.Sleep(100)
+        Next
+        Return False
+    End Function
+End Module
