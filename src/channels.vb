@@ -768,8 +768,8 @@ Partial Public Class Channels
             For ch = 0 To 4
                 sw.WriteLine(data(ch))
             Next
-            '****got through all loop values****
-            For m = 0 To main.gr.forxn
+            '****got through all loop values, oldest first: forx holds the newest at 0****
+            For m = main.gr.forxn To 0 Step -1
                 data(0) = New System.Text.StringBuilder(Str(m)) 'start off with line # then each data point
                 For ch2 = 0 To main.dch.numView - 1
                     ch = main.gr.forx(ch2, m) 'value at that point
@@ -805,7 +805,9 @@ Partial Public Class Channels
                 tFile = New WaveStreamWriter(fileName, 1 / d.timePsample, d.numCh, 32)
             End If
             d.cPacketInc = d.cConv
-            d.cPacketIdx = d.cPacketGraphIdx
+            ' getBidx steps before it reads: after a wrap the oldest packet follows the newest,
+            ' before one it is packet 0.
+            d.cPacketIdx = If(d.wrapped, d.cPacketGraphIdx, d.cPacketMax - d.cConv)
 
             scnt = d.numSamples()
 
