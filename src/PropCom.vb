@@ -392,8 +392,9 @@ Public Class PropCom
 
     ''' <summary>
     ''' With startN Nothing this picks the first candidate, otherwise the one after startN. A forced
-    ''' COM name is returned once only, so openPort tries it a single time. If startN is no longer
-    ''' listed, IndexOf gives -1 and the scan restarts at the first port.
+    ''' port name (COMn, or /dev/... off Windows) is returned once only, so openPort tries it a
+    ''' single time. If startN is no longer listed, IndexOf gives -1 and the scan restarts at the
+    ''' first port.
     ''' </summary>
     Public Function findPort(ByRef startN As String, ByVal br As Integer) As Object
         Dim i As Integer, startPort As Integer
@@ -404,7 +405,7 @@ Public Class PropCom
             If portName = "Auto" Then
                 startPort = 0
             Else
-                If portName.StartsWith("COM") Then
+                If portName.StartsWith("COM") OrElse portName.StartsWith("/dev/") Then
                     ' if forced com port just return
                     startN = portName
                     Return True
@@ -415,7 +416,7 @@ Public Class PropCom
             End If
         Else
             ' we are working our way thru port list
-            If portName.StartsWith("COM") Then Return False
+            If portName.StartsWith("COM") OrElse portName.StartsWith("/dev/") Then Return False
             If portName = "Auto" Then
                 startPort = Ports.IndexOf(startN) + 1
             Else

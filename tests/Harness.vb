@@ -66,6 +66,7 @@ Public Module Harness
                                             handled.Add(f)
                                             Dim text As String = DialogText(f)
                                             seen.Add(text)
+                                            Console.WriteLine("dialog {0}: {1}", f.GetType.Name, text)
                                             If answer Is Nothing Then f.Close() Else answer(f, text)
                                         Next
                                     End Sub
@@ -101,12 +102,22 @@ Public Module Harness
 
     Public Sub StopBoard()
         If board Is Nothing Then Return
-        board.Kill()
+        Process.Start("kill", board.Id.ToString).WaitForExit()
         board.WaitForExit()
         board = Nothing
         File.Delete("/dev/ttyUSB0")
         Thread.Sleep(300)
     End Sub
+
+    ''' <summary>Clicks a control as the user would, through its Click event.</summary>
+    Public Sub Press(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>The control with that name in the channel panel's Edit or Trigger group.</summary>
+    Public Function Panel(ByVal group As String, ByVal name As String) As Control
+        Return mf.dchP.Controls.OfType(Of GroupBox).First(Function(g) g.Text = group).Controls(name)
+    End Function
 
     ''' <summary>Waits up to ten seconds, pumping the UI thread, until test is true.</summary>
     Public Function WaitFor(ByVal test As Func(Of Boolean)) As Boolean

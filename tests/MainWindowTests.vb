@@ -8,7 +8,9 @@ Public Class MainWindowTests
                  Assert.Equal("1 ms/div", mf.TimeL.Items(13))
                  Assert.Equal("5 s/div", mf.TimeL.Items(24))
                  mf.TimeL.SelectedIndex = 2
-                 Assert.Equal("Disconnected", mf.CstatusL.Text)
+                 Using f As New MainForm
+                     Assert.Equal("Disconnected", f.CstatusL.Text)
+                 End Using
                  mf.TimeUB.PerformClick()
                  Assert.Equal("500 ns/div", mf.TimeL.Text)
                  Assert.Equal(0.000005, gr.timeScreen, 9)

@@ -11,6 +11,14 @@ Namespace My
             End Get
         End Property
 
+        ' Mono's settings provider saves a setting that still holds its default as empty, so
+        ' each is set to its own value before a save.
+        Private Sub MySettings_SettingsSaving(ByVal sender As Object, ByVal e As Global.System.ComponentModel.CancelEventArgs) Handles Me.SettingsSaving
+            For Each p As Global.System.Configuration.SettingsProperty In Me.Properties
+                Me(p.Name) = Me(p.Name)
+            Next
+        End Sub
+
         <Global.System.Configuration.UserScopedSettingAttribute(), Global.System.Configuration.DefaultSettingValueAttribute("True")>
         Public Property showgs() As Boolean
             Get

@@ -58,17 +58,20 @@ Module Board
     Sub ReadInput()
         Dim s As Stream = Console.OpenStandardInput()
         Dim buf(4095) As Byte
-        Do
-            Dim n As Integer = s.Read(buf, 0, buf.Length)
-            If n <= 0 Then Exit Do
-            For i As Integer = 0 To n - 1
-                input.Add(buf(i))
-            Next
-        Loop
-        input.Add(-1)
+        Try
+            Do
+                Dim n As Integer = s.Read(buf, 0, buf.Length)
+                If n <= 0 Then Exit Do
+                For i As Integer = 0 To n - 1
+                    input.Add(buf(i))
+                Next
+            Loop
+        Catch ex As IOException
+        End Try
+        Environment.Exit(0)
     End Sub
 
-    ''' <summary>The next byte from the PC, -1 at the end of input, -2 after timeout ms.</summary>
+    ''' <summary>The next byte from the PC, or -2 after timeout ms.</summary>
     Function NextByte(ByVal timeout As Integer) As Integer
         Dim b As Integer
         If pending >= 0 Then
@@ -80,10 +83,15 @@ Module Board
         Return -2
     End Function
 
+    ''' <summary>Writes to the PC; when socat has gone, the board goes too.</summary>
     Sub Send(ByVal bytes() As Byte)
         SyncLock output
-            output.Write(bytes, 0, bytes.Length)
-            output.Flush()
+            Try
+                output.Write(bytes, 0, bytes.Length)
+                output.Flush()
+            Catch ex As IOException
+                Environment.Exit(0)
+            End Try
         End SyncLock
     End Sub
 
@@ -169,28 +177,36 @@ Module Board
             Dim bit As Integer = If(i < 250, IterateLFSR(lfsr), (1 >> (i - 250)) And 1)
             Send(New Byte() {&HFE Or bit})
         Next
-        Dim first As Integer = NextByte(1000)
-        If first >= 0 And first <> &HF9 Then
-            pending = first
-            Dim upMode As Integer = TLong()
-            Dim n As Integer = TLong()
+        ' A load's bytes are &H92 plus bits; anything else is a command, and streaming goes on.
+        pending = NextByte(1000)
+        If pending >= &H92 And pending <= &HFB Then
+            Dim upMode As Long = TLong()
+            Dim n As Long = TLong()
             For i As Integer = 1 To n
-                TLong()
+                If upMode < 0 Or n < 0 Then Exit For
+                If TLong() < 0 Then n = -1
             Next
-            For i As Integer = 1 To If(upMode = 1, 1, 3)
+            For i As Integer = 1 To If(n < 0, 0, If(upMode = 1, 1, 3))
                 If NextByte(5000) <> &HF9 Then Exit For
                 Send(New Byte() {&HFE})
             Next
+        ElseIf pending = -2 Then
+            pending = -1
         End If
         streaming = True
     End Sub
 
-    ''' <summary>A long sent as 11 bytes of 3 bits each, low bits first (PropCom.TLong).</summary>
-    Function TLong() As Integer
-        Dim x As Integer = 0
+    ''' <summary>
+    ''' A long sent as 11 bytes of 3 bits each, low bits first (PropCom.TLong), as an unsigned
+    ''' value; -1 if the bytes stop coming.
+    ''' </summary>
+    Function TLong() As Long
+        Dim x As Long = 0
         For k As Integer = 0 To 10
-            Dim v As Integer = NextByte(1000) - &H92
-            Dim bits As Integer = (v And 1) Or ((v >> 2) And 2)
+            Dim b As Integer = NextByte(1000)
+            If b < 0 Then Return -1
+            Dim v As Integer = b - &H92
+            Dim bits As Long = (v And 1) Or ((v >> 2) And 2)
             If k < 10 Then bits = bits Or ((v >> 4) And 4)
             x = x Or (bits << (3 * k))
         Next
