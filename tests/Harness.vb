@@ -14,7 +14,7 @@ Public Module Harness
     Public Root As String = FindRoot()
 
     Private Function FindRoot() As String
-        Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+        Dim dir As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location)
         While Not Directory.Exists(Path.Combine(dir, "stubs"))
             dir = Path.GetDirectoryName(dir.TrimEnd("/"c))
         End While
@@ -34,6 +34,7 @@ Public Module Harness
                                       AddHandler f.Shown, Sub() shown.Set()
                                       Application.Run(f)
                                   End Sub)
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() StopBoard()
             uiThread.SetApartmentState(ApartmentState.STA)
             uiThread.IsBackground = True
             uiThread.Start()
