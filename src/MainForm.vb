@@ -453,8 +453,9 @@ Public Class MainForm
     Private Sub PicRedraw()
         While (running)
             ' The drawing itself runs on the UI thread: under Mono, text drawn from two threads at
-            ' once can crash the process.
+            ' once can crash the process. A call still queued when the window closes draws nothing.
             Pic.Invoke(Sub()
+                           If Pic.IsDisposed Then Return
                            If gImage Is Nothing Then
                                Image = New Bitmap(Pic.Width, gr.ph)
                                gImage = Graphics.FromImage(Image)

@@ -436,8 +436,10 @@ Public Class PropCom
         ' closing.
         ioMode = 0
         connected = False
-        mf.SConnectB.Checked = False
-        mf.CstatusL.Text = ""
+        onMainThread(Sub()
+                         mf.SConnectB.Checked = False
+                         mf.CstatusL.Text = ""
+                     End Sub)
         Try
             If COMPort.IsOpen Then Tracer("Closed comport", 0)
             COMPort.Close()
@@ -487,7 +489,8 @@ Public Class PropCom
                         ' meanwhile is discarded.
                         ioMode = 0
                         portName = prt
-                        Dim perror = dch.ProcessCfg(cfgstr, s)
+                        Dim perror As String = Nothing
+                        onMainThread(Sub() perror = dch.ProcessCfg(cfgstr, s))
                         If perror IsNot Nothing Then
                             stopIO()
                             s.addL(vbCrLf + "Error in configuration string:" & perror, 0)

@@ -54,6 +54,12 @@ Public Class Status
     End Sub
 
     Sub fdone(ByVal asyncResult As System.IAsyncResult)
+        ' Called on the task's thread; the dialog is closed and changed on its own thread, as add
+        ' does.
+        If InvokeRequired Then
+            Invoke(New Action(Of IAsyncResult)(AddressOf fdone), asyncResult)
+            Return
+        End If
         ' A nonzero result closes the dialog unless debugm is set, which keeps the log open for
         ' reading.
         result = func.EndInvoke(asyncResult)

@@ -21,6 +21,14 @@ Module main
         If My.Settings.doTrace Then traceIt &= text & vbCrLf
     End Sub
 
+    ''' <summary>
+    ''' Runs action on the main window's thread. The connection's worker threads change the
+    ''' window through it, as Mono's Windows Forms hangs or crashes on controls changed elsewhere.
+    ''' </summary>
+    Public Sub onMainThread(ByVal action As Action)
+        If mf.InvokeRequired Then mf.Invoke(action) Else action()
+    End Sub
+
     Public Sub msg(ByVal text As String)
         inmsg = True
         MsgBox(text)

@@ -34,7 +34,13 @@ Public Module Harness
                                       AddHandler f.Shown, Sub() shown.Set()
                                       Application.Run(f)
                                   End Sub)
-            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() StopBoard()
+            ' At the end the stand-in is stopped and the window closed, as the runtime does not end
+            ' while the window's thread waits for X events.
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub()
+                                                                StopBoard()
+                                                                mf.BeginInvoke(New Action(AddressOf mf.Close))
+                                                                uiThread.Join(10000)
+                                                            End Sub
             uiThread.SetApartmentState(ApartmentState.STA)
             uiThread.IsBackground = True
             uiThread.Start()
@@ -93,7 +99,10 @@ Public Module Harness
         StopBoard()
         File.Delete("/dev/ttyUSB0")
         Dim exe As String = Path.Combine(Root, "stubs/board/bin/Release/net48/board.exe")
-        board = Process.Start(New ProcessStartInfo("socat", String.Format("pty,raw,echo=0,link=/dev/ttyUSB0 ""EXEC:mono {0} '{1}'""", exe, cfg)) With {.UseShellExecute = False})
+        ' The string goes through the environment, so that one with spaces stays one argument.
+        Dim start As New ProcessStartInfo("socat", String.Format("pty,raw,echo=0,link=/dev/ttyUSB0 ""SYSTEM:exec mono {0} \\\""$BOARD_CFG\\\""""", exe)) With {.UseShellExecute = False}
+        start.EnvironmentVariables("BOARD_CFG") = cfg
+        board = Process.Start(start)
         For i As Integer = 1 To 50
             If File.Exists("/dev/ttyUSB0") Then Exit For
             Thread.Sleep(100)
