@@ -122,6 +122,9 @@ Public Class MainForm
                 If Welcome1.fname > "" Then
                     pio.loadRam(Welcome1.dir & "\" & Welcome1.fname & ".binary")
                 End If
+                ' Under Mono a message box the dialog owned (its links' errors) that is finalized
+                ' after the dialog's picture lays the dialog out again and ends the program.
+                Welcome1.Dispose()
             End If
         End If
         If My.Settings.connectLaunchC Then

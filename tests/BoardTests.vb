@@ -15,9 +15,11 @@ Public Class BoardTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        OnUI(Sub() pio.stopIO())
-        My.Settings.connectLaunchC = False
-        My.Settings.doTrace = False
+        OnUI(Sub()
+                 pio.stopIO()
+                 My.Settings.connectLaunchC = False
+                 My.Settings.doTrace = False
+             End Sub)
     End Sub
 
     Private Sub Connect()
@@ -145,8 +147,10 @@ Public Class BoardTests
         File.WriteAllBytes(Path.Combine(dir, "blink.binary"), Enumerable.Range(0, 400).Select(Function(i) CByte(i Mod 256)).ToArray)
         File.WriteAllText(Path.Combine(dir, "blink.spin"), "CON" & vbLf & "' blinks a pin")
         File.WriteAllBytes(Path.Combine(dir, "huge.binary"), New Byte(4 * 1002 - 1) {})
-        My.Settings.binFolder = dir
-        My.Settings.doTrace = True
+        OnUI(Sub()
+                 My.Settings.binFolder = dir
+                 My.Settings.doTrace = True
+             End Sub)
         For Each button As String In {"LoadRAMB", "LoadEpromB"}
             traceIt = ""
             Dim seen = WithDialogs(Sub() mf.doUpload(), Sub(f, text)
@@ -169,8 +173,10 @@ Public Class BoardTests
 
     <Fact>
     Public Sub ConnectsAtLaunchAndTellsWhenNoBoardAnswers()
-        My.Settings.connectLaunchC = True
-        OnUI(Sub() mf.StartIOatLaunch.Enabled = True)
+        OnUI(Sub()
+                 My.Settings.connectLaunchC = True
+                 mf.StartIOatLaunch.Enabled = True
+             End Sub)
         Assert.True(WaitFor(Function() pio.connected))
         OnUI(Sub() pio.stopIO())
         StopBoard()

@@ -5,10 +5,12 @@ Public Class DialogTests
     Implements IDisposable
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        OnUI(Sub() pio.stopIO())
-        My.Settings.doTrace = False
-        My.Settings.showgs = False
-        My.Settings.binFolder = "."
+        OnUI(Sub()
+                 pio.stopIO()
+                 My.Settings.doTrace = False
+                 My.Settings.showgs = False
+                 My.Settings.binFolder = "."
+             End Sub)
         StopBoard()
     End Sub
 
@@ -33,9 +35,11 @@ Public Class DialogTests
                         p.OK_Button.PerformClick()
                     End Sub)
         ' A new instance reads the saved file, as the next start does.
-        Dim saved As New My.MySettings
-        Assert.Equal({"Auto", "10", "2"}, {saved.comL, saved.bufferL, saved.autoL})
-        Assert.True(saved.doTrace)
+        OnUI(Sub()
+                 Dim saved As New My.MySettings
+                 Assert.Equal({"Auto", "10", "2"}, {saved.comL, saved.bufferL, saved.autoL})
+                 Assert.True(saved.doTrace)
+             End Sub)
         Assert.Equal(1000000, d.buffersize)
         WithDialogs(Sub() mf.PreferencesToolStripMenuItem.PerformClick(),
                     Sub(f, text)
@@ -143,8 +147,10 @@ Public Class DialogTests
     <Fact>
     Public Sub NewClearsAndPropertiesShowTheLayout()
         LoadCsv()
-        My.Settings.doTrace = True
-        Tracer("a line of the log", 0)
+        OnUI(Sub()
+                 My.Settings.doTrace = True
+                 Tracer("a line of the log", 0)
+             End Sub)
         Dim seen = WithDialogs(Sub() mf.PropertiesToolStripMenuItem.PerformClick())
         Assert.Contains("a line of the log", seen.Single)
         Assert.Contains("Title=T;LSA=False;Viewing=2;Editing=0;0=0;1=1;|Channels=2;", seen.Single)

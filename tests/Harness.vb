@@ -64,9 +64,13 @@ Public Module Harness
     Public Function WithDialogs(ByVal action As Action, Optional ByVal answer As Action(Of Form, String) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
         Dim handled As New HashSet(Of Form)
+        Dim answerFailure As Exception = Nothing
         OnUI(Sub()
                  Dim t As New Windows.Forms.Timer With {.Interval = 100}
                  AddHandler t.Tick, Sub()
+                                        ' A dialog whose Load is still running (Preferences pumps events while it
+                                        ' stops the port) is not ready to be answered.
+                                        If New StackTrace().GetFrames().Any(Function(fr) fr.GetMethod().Name = "OnLoad") Then Return
                                         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
                                             If f Is mf OrElse Not f.Visible OrElse handled.Contains(f) Then Continue For
                                             If TypeOf f Is Status AndAlso Not CType(f, Status).okB.Enabled Then Continue For
@@ -74,7 +78,13 @@ Public Module Harness
                                             Dim text As String = DialogText(f)
                                             seen.Add(text)
                                             Console.WriteLine("dialog {0}: {1}", f.GetType.Name, text)
-                                            If answer Is Nothing Then f.Close() Else answer(f, text)
+                                            Try
+                                                If answer Is Nothing Then f.Close() Else answer(f, text)
+                                            Catch ex As Exception
+                                                ' A failed check closes the dialog, so the test ends with it.
+                                                answerFailure = ex
+                                                f.Close()
+                                            End Try
                                         Next
                                     End Sub
                  t.Start()
@@ -84,6 +94,7 @@ Public Module Harness
                      t.Dispose()
                  End Try
              End Sub)
+        If answerFailure IsNot Nothing Then Throw New Exception(answerFailure.Message, answerFailure)
         Return seen
     End Function
 
