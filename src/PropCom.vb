@@ -399,13 +399,14 @@ Public Class PropCom
     Public Function findPort(ByRef startN As String, ByVal br As Integer) As Object
         Dim i As Integer, startPort As Integer
         Dim Ports As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Computer.Ports.SerialPortNames
+        Dim forced As Boolean = portName.StartsWith("COM") OrElse portName.StartsWith("/dev/")
 
         If startN Is Nothing Then
             ' brand new, first time here
             If portName = "Auto" Then
                 startPort = 0
             Else
-                If portName.StartsWith("COM") OrElse portName.StartsWith("/dev/") Then
+                If forced Then
                     ' if forced com port just return
                     startN = portName
                     Return True
@@ -416,7 +417,7 @@ Public Class PropCom
             End If
         Else
             ' we are working our way thru port list
-            If portName.StartsWith("COM") OrElse portName.StartsWith("/dev/") Then Return False
+            If forced Then Return False
             If portName = "Auto" Then
                 startPort = Ports.IndexOf(startN) + 1
             Else

@@ -15,11 +15,7 @@ Public Class BoardTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        OnUI(Sub()
-                 pio.stopIO()
-                 My.Settings.connectLaunchC = False
-                 My.Settings.doTrace = False
-             End Sub)
+        Disconnect()
     End Sub
 
     Private Sub Connect()

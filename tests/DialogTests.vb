@@ -5,12 +5,7 @@ Public Class DialogTests
     Implements IDisposable
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        OnUI(Sub()
-                 pio.stopIO()
-                 My.Settings.doTrace = False
-                 My.Settings.showgs = False
-                 My.Settings.binFolder = "."
-             End Sub)
+        Disconnect()
         StopBoard()
     End Sub
 

@@ -130,6 +130,17 @@ Public Module Harness
         Thread.Sleep(300)
     End Sub
 
+    ''' <summary>Disconnects and puts back the settings that tests change.</summary>
+    Public Sub Disconnect()
+        OnUI(Sub()
+                 pio.stopIO()
+                 My.Settings.connectLaunchC = False
+                 My.Settings.doTrace = False
+                 My.Settings.showgs = False
+                 My.Settings.binFolder = "."
+             End Sub)
+    End Sub
+
     ''' <summary>Clicks a control as the user would, through its Click event.</summary>
     Public Sub Press(ByVal c As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
