@@ -13,7 +13,14 @@ Public Class DialogTests
         Dim f As String = Path.Combine(Path.GetTempPath(), "dialog.csv")
         File.WriteAllText(f, "Title,T,Channels,2,Time,0.01,LSA,False" & vbLf & "Name,a,b" & vbLf & "Offset,0,0" & vbLf & "Scale,200,200" & vbLf & "IsDC,True,True" & vbLf &
                           String.Join(vbLf, Enumerable.Range(0, 200).Select(Function(i) String.Format("{0},{0},{1}", i, i Mod 7))))
-        OnUI(Sub() dch.opencsv(f))
+        OnUI(Sub()
+                 ' As File > Open does, AutoCenter is off while the loaded data is shown: a click
+                 ' each way, so its interval follows the box whatever doSettings left.
+                 If Not mf.AutoB.Checked Then Press(mf.AutoB)
+                 Press(mf.AutoB)
+                 Assert.False(mf.AutoB.Checked)
+                 dch.opencsv(f)
+             End Sub)
     End Sub
 
     <Fact>
