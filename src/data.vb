@@ -405,7 +405,7 @@ Public Class data
         Dim i As Integer
         Dim sb As StringBuilder
         sb = New StringBuilder
-        sb.AppendFormat("Channels={0};Baud={1};Packet={2};EndTime={3};Fmode={4};", numCh, baud, packetLen, cPacketMid, fileMode)
+        sb.AppendFormat("Channels={0};Baud={1};Packet={2};EndTime={3};Timescale={4};", numCh, baud, packetLen, cPacketMid, gr.timediv(mf.TimeL.SelectedIndex))
         For i = 0 To numCh - 1
             ' Field order matches what processFileCfg reads back from a(1) to a(6).
             sb.AppendFormat("{0}={1}={2}={3}={4}={5}={6};", i, name(i), cntOffset(i), cntPfull(i), acMode(i), isbyte(i), bOffset(i))

@@ -70,6 +70,7 @@ Public Class CaptureTests
         OnUI(Sub()
                  dch.opencsv(HandMadeCsv(300))
                  dch.remove(1)
+                 mf.TimeL.SelectedIndex = 22
                  Dim f As String = Path.Combine(dir, "saved.wav")
                  dch.SaveWAV(f)
                  Assert.True(File.Exists(f & ".comments"))
@@ -83,6 +84,7 @@ Public Class CaptureTests
                  Assert.Equal({"up", "down"}, d.name)
                  Assert.Equal(1, dch.numView)
                  Assert.Equal(0, dch.viewIdx(0))
+                 Assert.Equal(22, mf.TimeL.SelectedIndex)
                  Assert.Equal(Enumerable.Range(0, 298).Select(Function(i) 65536 * i), Samples(0).Take(298))
              End Sub)
     End Sub
