@@ -819,6 +819,11 @@ Partial Public Class Channels
                     If d.isframe(chi) Then
                         If si < d.framesize Then
                             bc = numToBytes(d.fastBuffer, si * 4, chi, byts, bc, save16)
+                        Else
+                            ' Past the frame the channel is 0, as fillArray plots it, so every
+                            ' row keeps all numCh channels.
+                            Array.Clear(byts, bc, If(save16, 2, 4))
+                            bc += If(save16, 2, 4)
                         End If
                     Else
                         bc = numToBytes(d.vals, bidx, chi, byts, bc, save16)

@@ -7,7 +7,7 @@ Imports System.Threading
 ''' </summary>
 Public Class BoardTests
     Implements IDisposable
-    Const Cfg As String = "Test:1ms/div:dso:count+,level=+,slider#50.0.255+,flag!+,small%+,frame*@+"
+    Public Const Cfg As String = "Test:1ms/div:dso:count+,level=+,slider#50.0.255+,flag!+,small%+,frame*@+"
 
     Public Sub New()
         OnUI(Sub() mf.NewToolStripMenuItem.PerformClick())

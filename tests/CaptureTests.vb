@@ -90,6 +90,34 @@ Public Class CaptureTests
     End Sub
 
     <Fact>
+    Public Sub WavWithAFrameChannelKeepsEachChannelInPlace()
+        OnUI(Sub() mf.NewToolStripMenuItem.PerformClick())
+        StartBoard(BoardTests.Cfg)
+        Try
+            Assert.Empty(WithDialogs(Sub() Press(mf.SConnectB)))
+            OnUI(Sub()
+                     Panel("Edit", "T0").Text = "300000"
+                     Press(Panel("Edit", "E0"))
+                 End Sub)
+            Assert.True(WaitFor(Function() d.getLast(1) = 300000 AndAlso d.numSamples() > 500))
+        Finally
+            Disconnect()
+        End Try
+        OnUI(Sub()
+                 ' SaveWAV starts at packet 0 of an unwrapped buffer; a row keeps a long's upper 16 bits.
+                 Assert.False(d.wrapped)
+                 Dim n As Integer = d.numSamples()
+                 Dim level = Samples(1).Take(n).Select(Function(v) v And &HFFFF0000).ToArray
+                 Assert.Contains(262144, level.Skip(400))
+                 Dim f As String = Path.Combine(dir, "frame.wav")
+                 dch.SaveWAV(f)
+                 dch.OpenWAV(f)
+                 Assert.Equal(level, Samples(1).Take(n))
+                 Assert.All(Samples(5).Skip(400).Take(n - 400), Sub(v) Assert.Equal(0, v))
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ForeignWavLoadsOneChannelPerWavChannel()
         Dim f As String = Path.Combine(dir, "foreign.wav")
         File.Delete(f & ".comments")
