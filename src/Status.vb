@@ -1,7 +1,7 @@
 Imports System.Threading
 
 ''' <summary>
-''' Runs func on a background thread as soon as the form loads, passing this form so the task can
+''' Runs func on a background thread once the form is shown, passing this form so the task can
 ''' log progress through addL.
 ''' </summary>
 Public Class Status
@@ -37,7 +37,7 @@ Public Class Status
     End Sub
 
 
-    Private Sub Status_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Status_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         result = 0
 
         inmsg = True

@@ -818,7 +818,7 @@ Partial Public Class Channels
                 For chi = 0 To d.numCh - 1
                     If d.isframe(chi) Then
                         If si < d.framesize Then
-                            bc = numToBytes(d.fastBuffer, si * 4, chi, byts, bc, save16)
+                            bc = numToBytes(d.fastBuffer, si * 4 - d.bOffset(chi), chi, byts, bc, save16)
                         Else
                             ' Past the frame the channel is 0, as fillArray plots it, so every
                             ' row keeps all numCh channels.

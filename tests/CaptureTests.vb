@@ -109,10 +109,12 @@ Public Class CaptureTests
                  Dim n As Integer = d.numSamples()
                  Dim level = Samples(1).Take(n).Select(Function(v) v And &HFFFF0000).ToArray
                  Assert.Contains(262144, level.Skip(400))
+                 Dim frame = Enumerable.Range(0, d.framesize).Select(Function(i) BitConverter.ToInt32(d.fastBuffer, i * 4) And &HFFFF0000).ToArray
                  Dim f As String = Path.Combine(dir, "frame.wav")
                  dch.SaveWAV(f)
                  dch.OpenWAV(f)
                  Assert.Equal(level, Samples(1).Take(n))
+                 Assert.Equal(frame, Samples(5).Take(frame.Length))
                  Assert.All(Samples(5).Skip(400).Take(n - 400), Sub(v) Assert.Equal(0, v))
              End Sub)
     End Sub
