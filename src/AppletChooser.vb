@@ -120,7 +120,7 @@ Public Class AppletChooser
         Try
             Dim command As String
             command = dir & "\" & fname & ".spin"
-            command = String.Format(command)
+            command = String.Format("{0}", command)
             ' Opens the .spin file with whatever program Windows associates with it.
             Process.Start(command)
         Catch

@@ -127,7 +127,8 @@ Public Class MainForm
                 Welcome1.Dispose()
             End If
         End If
-        If My.Settings.connectLaunchC Then
+        ' A later tick reconnects what leaving the window disconnected.
+        If My.Settings.connectLaunchC Or wasConnected Then
             pio.startIO()
         End If
     End Sub
@@ -458,13 +459,16 @@ Public Class MainForm
             ' The drawing itself runs on the UI thread: under Mono, text drawn from two threads at
             ' once can crash the process. A call still queued when the window closes draws nothing.
             Pic.Invoke(Sub()
-                           If Pic.IsDisposed Then Return
+                           ' A minimized window has no width to draw in.
+                           If Pic.IsDisposed Or Pic.Width = 0 Then Return
                            If gImage Is Nothing Then
                                Image = New Bitmap(Pic.Width, gr.ph)
                                gImage = Graphics.FromImage(Image)
                            End If
                            gr.graph(gImage)
-                           Pic.CreateGraphics().DrawImageUnscaled(Image, 0, 0)
+                           Using pg As Graphics = Pic.CreateGraphics()
+                               pg.DrawImageUnscaled(Image, 0, 0)
+                           End Using
                        End Sub)
             Threading.Thread.Sleep(20)
         End While
@@ -474,6 +478,10 @@ Public Class MainForm
     Private Sub Pic_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Pic.Resize
         ' Clearing gImage makes PicRedraw allocate a bitmap at the new size. The graph height
         ' excludes the scrollbar.
+        If gImage IsNot Nothing Then
+            gImage.Dispose()
+            Image.Dispose()
+        End If
         gImage = Nothing
         gr.resize(Pic.Width, Pic.Height - TimeScroll.Height)
     End Sub
@@ -549,6 +557,8 @@ Public Class MainForm
             Tracer(My.Settings.autoL, 1)
             prettifySleep = 1
         End Try
+        ' The interval keeps AutoCenter off while its box is unticked.
+        SprettifyC_CheckedChanged(AutoB, EventArgs.Empty)
     End Sub
     Private Sub PreferencesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreferencesToolStripMenuItem.Click
         inmsg = True

@@ -246,7 +246,7 @@ Public Class PropCom
                             ' Resync by finding two markers exactly one wire packet apart and
                             ' restarting at the second with sawStartM = 1. The state-1 branch then
                             ' wants a third marker before any packet is copied.
-                            For startM = startM To inBufferIdx - prevstartm
+                            For startM = startM To inBufferIdx - prevstartm - 1
                                 If inbuffer(startM) = &HEE AndAlso inbuffer(startM + prevstartm) = &HEE Then
                                     sawStartM = 1
                                     startM += prevstartm
@@ -623,10 +623,12 @@ Public Class PropCom
         Next
     End Sub
     Sub readB(ByRef b() As Byte, ByVal n As Integer)
+        Dim got As Integer = 0
         Try
+            ' Each read adds to what the earlier ones brought.
             For i As Integer = 0 To 5
-                n -= COMPort.Read(b, 0, n)
-                If n = 0 Then Return
+                got += COMPort.Read(b, got, n - got)
+                If got = n Then Return
             Next
         Catch e As Exception
         End Try
@@ -666,13 +668,12 @@ Public Class PropCom
         s.addL("Loading to Propeller: " + fname.Substring(fname.LastIndexOf("\") + 1), 0)
         ' copy file to memory
         Try
-            Dim d1 As FileStream = File.OpenRead(fname)
-            Dim b As BinaryReader = New BinaryReader(d1)
-            For j As Integer = 1 To (b.BaseStream.Length / 4)
-                longm(n) = b.ReadInt32()
-                n += 1
-            Next
-            b.Close()
+            Using b As BinaryReader = New BinaryReader(File.OpenRead(fname))
+                For j As Integer = 1 To (b.BaseStream.Length / 4)
+                    longm(n) = b.ReadInt32()
+                    n += 1
+                Next
+            End Using
         Catch e As Exception
             s.addL("Problem with file:" + fname, 0)
             Return 0

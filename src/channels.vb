@@ -196,7 +196,7 @@ Partial Public Class Channels
                     '***trigger panel
                     xpos = 3
                     g = Me.cfgCtrl(New GroupBox, "N", "Trigger", ecol, 3, tY, .S3.Width, .dchP, "")
-                    g.Height = (numTrigger + 1) * 23 + 23
+                    g.Height = (numTrigger * 2) * 23 + 23
                     ypos = 17
                     For tcol = 0 To numTrigger - 1
                         col = triggerIdx(tcol)
@@ -370,9 +370,10 @@ Partial Public Class Channels
                 Case "Q", "W", "Y"
                     '***trigger click***
                     With b.Parent.Controls
-                        ' Every trigger is recomputed from its Y combo and W button, not just the
-                        ' clicked row. An unchecked W means falling.
+                        ' Every bit-mode trigger is recomputed from its Y combo and W button, not
+                        ' just the clicked row. An unchecked W means falling.
                         For i = 0 To numTrigger - 1
+                            If d.triggerMode(Me.triggerIdx(i)) <> 0 Then Continue For
                             combo = .Item(.IndexOfKey("Y" + i.ToString))
                             c = combo.Items(combo.SelectedIndex).ToString
                             Me.calcTrigger(Me.triggerIdx(i), c, _
@@ -383,7 +384,9 @@ Partial Public Class Channels
                 Case "R"
                     '********************manual send all trigger section*******************
                     With b.Parent.Controls
+                        ' Only mask-mode triggers have the T and V boxes.
                         For i = 0 To numTrigger - 1
+                            If d.triggerMode(Me.triggerIdx(i)) <> 1 Then Continue For
                             Me.calcTrigger(Me.triggerIdx(i), .Item(.IndexOfKey("T" + i.ToString)).Text, _
                                            .Item(.IndexOfKey("V" + i.ToString)), "")
                         Next
@@ -594,7 +597,7 @@ Partial Public Class Channels
             fs = CInt((d.numCh * tFile.BitsPerSample) / 8)
             ReDim byts(fs)
             bidx = 0
-            For i = 0 To tBytes
+            For i = 0 To tBytes - 1
                 tFile.Read(byts, fs)
 
                 bc = 0
@@ -1419,7 +1422,7 @@ Partial Public Class Channels
                 For i = row To numView
                     viewIdx(i) = viewIdx(i + 1)
                 Next
-                For i = 0 To numView
+                For i = 0 To numView - 1
                     changeTraceScale(i, 1)
                 Next
             ElseIf row < 20 Then

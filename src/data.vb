@@ -419,7 +419,7 @@ Public Class data
         BIdx = 0
         cPacketGraphIdx = 0
         wrapped = False
-        Array.Clear(vals, 0, buffersize - 1)
+        Array.Clear(vals, 0, vals.Length)
     End Sub
     Public Sub changeNumCh(ByVal tn)
         Dim x As Integer

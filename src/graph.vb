@@ -75,6 +75,7 @@ Public Class Graph
         g = Graphics.FromImage(bmap)
         g.Clear(Color.White)
         graph(g)
+        g.Dispose()
         pw = p
         takePic = False
         Return bmap
@@ -128,11 +129,11 @@ Public Class Graph
                 ' example, h=400 with 2 channels gives top+100 and top+300.
                 txttop(i) = top + (h * (2 * i + 1)) / (dch.numView * 2)
                 ' A legend that would overlap the one above is pushed to lim, and lim then moves
-                ' 28 px, which is the two 14 px rows that each trace legend uses.
+                ' 28 px below it, which is the two 14 px rows that each trace legend uses.
                 If txttop(i) < lim Then  'is the top coordinate OK for the next one ?
                     txttop(i) = lim 'No, set all of them to the lim
-                    lim = lim + 28 'move the new lim down
                 End If
+                lim = txttop(i) + 28 'move the new lim down
             Next i
         End If
     End Sub
@@ -243,8 +244,8 @@ Public Class Graph
     Sub doStats()
         Dim i, x, cha As Integer
         Dim tot As Long
-        ' This array is new on each call, so slots past forxn stay 0 and are sorted in with the
-        ' data.
+        ' This array is new on each call; with fewer than 100 samples only the forxn + 1 taken
+        ' are sorted, and no samples (forxn = -1) give 0.
         Dim pts(100) As Integer
         For x = 0 To dch.numView - 1
             cha = dch.viewIdx(x)
@@ -254,13 +255,13 @@ Public Class Graph
                     pts(i) = forx(x, i)
                     tot = tot + pts(i)
                 Next
-                System.Array.Sort(pts)
-                d.min(cha) = pts(1)
-                d.max(cha) = pts(99)
-                d.avg(cha) = tot / forxn
+                System.Array.Sort(pts, 0, forxn + 1)
+                d.min(cha) = pts(0)
+                d.max(cha) = pts(Math.Max(forxn, 0))
+                d.avg(cha) = tot / Math.Max(forxn + 1, 1)
             Else
                 ' Takes 101 evenly spaced samples (forxn=500 reads indices 0, 5, ..., 500). The 3
-                ' lowest and 3 highest are dropped from min and max after sorting.
+                ' lowest and 3 highest are dropped from min, max and the average of the 95 left.
                 For i = 0 To 100
                     pts(i) = forx(x, (i * forxn) \ 100)
                 Next
@@ -270,7 +271,7 @@ Public Class Graph
                 For i = 3 To 97
                     tot = tot + pts(i)
                 Next
-                d.avg(cha) = tot / 94
+                d.avg(cha) = tot / 95
             End If
         Next
     End Sub
@@ -332,11 +333,13 @@ Public Class Graph
             Catch ex As Exception
                 Tracer("problem", 0)
             End Try
+            pen.Dispose()
             ' the y-value of the center line for a given channel. 0V or whatever.
             ln = top + d.cntOffset(ch) * vno 'vno is the zoom (number of pixels per volt
             If ln > top And ln < bot Then
                 pen = New Pen(mcolors(x), 1)
                 g.DrawLine(pen, lt, ln, rt, ln)
+                pen.Dispose()
             End If
         Next
     End Sub
@@ -411,6 +414,10 @@ Public Class Graph
             g.DrawRectangle(Pens.Black, 2, 2, pw - 3, ph - 3)
         Catch ex As Exception
             Tracer("Graphing problem " & ex.ToString, 0)
+        Finally
+            name.Dispose()
+            text_char.Dispose()
+            text_base.Dispose()
         End Try
     End Sub
 
@@ -425,7 +432,7 @@ Public Class Graph
             ' Sample 0 sits at the right edge, so numpts - showV is the sample under the cursor.
             ' For frame channels it is counted from the other end.
             fc = numpts - showV
-            If d.isframe(m) And fc <> 0 Then
+            If d.isframe(di) And fc <> 0 Then
                 fc = numpts - fc
             End If
             ' In trace mode there is no "Channel:" header row, so header codes shift down one (-4
@@ -452,16 +459,18 @@ Public Class Graph
                 Case -6
                     toolstr = String.Format("Speed at which data is updated")
                 Case -7
-                    toolstr = String.Format("Time from mouse cursor to last measurement")
-                Case -8
                     toolstr = String.Format("Time from graph center to last measurement")
+                Case -8
+                    toolstr = String.Format("Time from mouse cursor to last measurement")
                 Case Is >= 0
                     toolstr = tips(c)
                 Case Else
                     Return False
             End Select
             mf.ToolTip.Active = True
-            ifw = mf.StatusStrip1.CreateGraphics.MeasureString(toolstr, mf.StatusStrip1.Font, 1000).Width
+            Using sg As Graphics = mf.StatusStrip1.CreateGraphics
+                ifw = sg.MeasureString(toolstr, mf.StatusStrip1.Font, 1000).Width
+            End Using
             ' A tip that would run past the right edge of Pic is moved left so that it ends at
             ' Pic.Right.
             If (mx + ifw) > mf.Pic.Right Then
@@ -545,7 +554,7 @@ Public Class Graph
             bfont = New Font("courier", 8)
             di = dch.viewIdx(m)
             fc = numpts - showV 'left most value to show
-            If d.isframe(m) And fc <> 0 Then
+            If d.isframe(di) And fc <> 0 Then
                 fc = numpts - fc 'number of packets from back
             End If
             ctext = prettyNum(di, fc, m, 14) ' get presentable number
@@ -573,6 +582,9 @@ Public Class Graph
             drawBts(m, di, 0, dx, txttop(m) + 14, g, bfont)
         Catch ex As Exception
             Tracer(ex.ToString, 0)
+        Finally
+            lfont.Dispose()
+            bfont.Dispose()
         End Try
     End Sub
 

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports System.Threading
 
 ''' <summary>
@@ -92,6 +93,38 @@ Public Class BoardTests
             OnUI(Sub() Assert.Equal(8, BitConverter.ToInt32(d.fastBuffer, 399 * 4) And 8))
             Thread.Sleep(50)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub MaskAndBitTriggersAreSetSideBySide()
+        StartBoard("Two:1ms/div:dso:count+,level=+@1.1.1,frame*@+")
+        Connect()
+        OnUI(Sub()
+                 Dim group = mf.dchP.Controls.OfType(Of GroupBox).First(Function(g) g.Text = "Trigger")
+                 Assert.All(group.Controls.Cast(Of Control), Sub(c) Assert.True(c.Bottom <= group.Height, c.Name))
+                 CType(Panel("Trigger", "Y1"), ComboBox).SelectedIndex = 3
+                 Press(Panel("Trigger", "W1"))
+                 Assert.Equal({8, 8}, {d.triggerMask(2), d.triggerValue(2)})
+                 Panel("Trigger", "T0").Text = "3"
+                 Panel("Trigger", "V0").Text = "2"
+                 mf.SendL.Text = ""
+                 Press(Panel("Trigger", "R0"))
+                 Assert.Equal({3, 2}, {d.triggerMask(1), d.triggerValue(1)})
+                 Assert.Equal(" Trigger+, ", mf.SendL.Text)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ReconnectsWhenTheWindowIsActiveAgain()
+        Connect()
+        OnUI(Sub()
+                 My.Settings.connectInactiveC = True
+                 inmsg = False
+                 GetType(Form).GetMethod("OnDeactivate", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(mf, {EventArgs.Empty})
+                 Assert.False(pio.connected)
+                 GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(mf, {EventArgs.Empty})
+             End Sub)
+        Assert.True(WaitFor(Function() pio.connected))
     End Sub
 
     <Fact>

@@ -57,6 +57,17 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub PreferencesLeaveAutoCenterOffWhileUnticked()
+        LoadCsv()
+        WithDialogs(Sub() mf.PreferencesToolStripMenuItem.PerformClick(), Sub(f, text) CType(f, Preferences).OK_Button.PerformClick())
+        OnUI(Sub() d.cntPfull(0) = 7)
+        Threading.Thread.Sleep(1500)
+        OnUI(Sub() Assert.Equal(7.0F, d.cntPfull(0)))
+        OnUI(Sub() Press(mf.AutoB))
+        Assert.True(WaitFor(Function() d.cntPfull(0) <> 7))
+    End Sub
+
+    <Fact>
     Public Sub ToolStringIsOneTheBoardAnnouncesAndReadsBack()
         Dim made As String = Nothing
         WithDialogs(Sub() mf.ConfigurationStringToolToolStripMenuItem.PerformClick(),

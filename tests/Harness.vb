@@ -135,6 +135,7 @@ Public Module Harness
         OnUI(Sub()
                  pio.stopIO()
                  My.Settings.connectLaunchC = False
+                 My.Settings.connectInactiveC = False
                  My.Settings.doTrace = False
                  My.Settings.showgs = False
                  My.Settings.binFolder = "."

@@ -67,4 +67,29 @@ Public Class MainWindowTests
                  gr.resize(mf.Pic.Width, mf.Pic.Height - mf.TimeScroll.Height)
              End Sub)
     End Sub
+
+    <Fact>
+    Public Sub StatsTakeOnlyTheSamplesShown()
+        OnUI(Sub()
+                 Assert.Null(dch.ProcessCfg("a+", New Status))
+                 For i As Integer = 0 To 49
+                     gr.forx(0, i) = 10 + i
+                 Next
+                 gr.forxn = 49
+                 gr.doStats()
+                 Assert.Equal({10, 59}, {d.min(0), d.max(0)})
+                 Assert.Equal(34.5F, d.avg(0))
+                 gr.forxn = 0
+                 gr.doStats()
+                 Assert.Equal(10.0F, d.avg(0))
+                 ' From 100 samples on, 101 spread over them (0, 2, ... 200) less the 3 lowest and highest.
+                 For i As Integer = 0 To 200
+                     gr.forx(0, i) = i
+                 Next
+                 gr.forxn = 200
+                 gr.doStats()
+                 Assert.Equal({6, 194}, {d.min(0), d.max(0)})
+                 Assert.Equal(100.0F, d.avg(0))
+             End Sub)
+    End Sub
 End Class
