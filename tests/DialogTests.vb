@@ -14,10 +14,8 @@ Public Class DialogTests
         File.WriteAllText(f, "Title,T,Channels,2,Time,0.01,LSA,False" & vbLf & "Name,a,b" & vbLf & "Offset,0,0" & vbLf & "Scale,200,200" & vbLf & "IsDC,True,True" & vbLf &
                           String.Join(vbLf, Enumerable.Range(0, 200).Select(Function(i) String.Format("{0},{0},{1}", i, i Mod 7))))
         OnUI(Sub()
-                 ' As File > Open does, AutoCenter is off while the loaded data is shown: a click
-                 ' each way, so its interval follows the box whatever doSettings left.
-                 If Not mf.AutoB.Checked Then Press(mf.AutoB)
-                 Press(mf.AutoB)
+                 ' As File > Open does, AutoCenter is off while the loaded data is shown.
+                 If mf.AutoB.Checked Then Press(mf.AutoB)
                  Assert.False(mf.AutoB.Checked)
                  dch.opencsv(f)
              End Sub)
