@@ -68,7 +68,7 @@ Public Class AppletChooser
         Close()
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub AppletChooser_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         updateList()
         Try
             PreviewT.Font = New Font("Parallax", 10)

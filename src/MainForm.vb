@@ -140,7 +140,7 @@ Public Class MainForm
     ''' The sign of prettifySleep carries the AutoCenter state and its magnitude keeps the interval,
     ''' so turning AutoB off and on again restores the same period without rereading settings.
     ''' </summary>
-    Private Sub SprettifyC_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AutoB.CheckedChanged
+    Private Sub AutoB_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AutoB.CheckedChanged
         prettifySleep = Math.Abs(prettifySleep)
         If Not AutoB.Checked Then
             prettifySleep = prettifySleep * (-1)
@@ -347,7 +347,7 @@ Public Class MainForm
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
         About.Show()
     End Sub
-    Private Sub STriggerB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TriggerB.Click
+    Private Sub TriggerB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TriggerB.Click
         If Not gr.doGraph Then Exit Sub
         ' The trigger goes on the first frame channel only; without one, the message is shown
         ' instead.
@@ -361,13 +361,13 @@ Public Class MainForm
         msg("Trigger is only available if one of your Channels is a Frame Channel")
     End Sub
 
-    Private Sub eChB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditB.Click
+    Private Sub EditB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EditB.Click
         If Not gr.doGraph Then Exit Sub
         dch.addEdit(ChannelL.SelectedIndex, Nothing, 0)
         dch.updateChUI(False)
     End Sub
 
-    Private Sub dChV_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewB.Click
+    Private Sub ViewB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewB.Click
         If Not gr.doGraph Then Exit Sub
         dch.addView(ChannelL.SelectedIndex)
         AutoB.Checked = True
@@ -521,12 +521,12 @@ Public Class MainForm
     Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         Me.Close()
     End Sub
-    Private Sub STSCombo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimeL.SelectedIndexChanged
+    Private Sub TimeL_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TimeL.SelectedIndexChanged
         ' An ignoreA value of 1 is cleared by any timescale change.
         If pio.ignoreA = 1 Then pio.ignoreA = 0
         gr.timechange()
     End Sub
-    Private Sub STitle_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TitleT.TextChanged
+    Private Sub TitleT_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TitleT.TextChanged
         gr.title = TitleT.Text
     End Sub
     Private Sub doSettings()
@@ -558,7 +558,7 @@ Public Class MainForm
             prettifySleep = 1
         End Try
         ' The interval keeps AutoCenter off while its box is unticked.
-        SprettifyC_CheckedChanged(AutoB, EventArgs.Empty)
+        AutoB_CheckedChanged(AutoB, EventArgs.Empty)
     End Sub
     Private Sub PreferencesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreferencesToolStripMenuItem.Click
         inmsg = True
@@ -589,7 +589,7 @@ Public Class MainForm
             TimeL.SelectedIndex += 1
         End If
     End Sub
-    Private Sub SLSA_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LSAB.CheckedChanged
+    Private Sub LSAB_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LSAB.CheckedChanged
         AutoB.Visible = Not LSAB.Checked
         gr.LSA = LSAB.Checked
         gr.doTxtTop()

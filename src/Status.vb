@@ -37,7 +37,7 @@ Public Class Status
     End Sub
 
 
-    Private Sub Status_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub Status_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         result = 0
 
         inmsg = True

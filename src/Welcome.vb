@@ -54,7 +54,7 @@ Public Class Welcome
         LV.Select()
     End Sub
 
-    Private Sub LoadRAMB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadB.Click
+    Private Sub LoadB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadB.Click
         main.pio.upMode = 3
         doUpload(fname)
     End Sub
@@ -64,7 +64,7 @@ Public Class Welcome
         Me.Close()
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Welcome_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         dir = My.Settings.binFolder
         updateList()
         greeting.Text = "Welcome to Viewport!" & vbNewLine & _
@@ -92,7 +92,7 @@ Public Class Welcome
         Me.Close()
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sgc.CheckedChanged
+    Private Sub sgc_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles sgc.CheckedChanged
         ' The setting changes on every toggle, not only when the dialog closes.
         My.Settings.showgs = sgc.Checked
     End Sub
