@@ -226,12 +226,12 @@ Public Class PropCom
                                 ' = 0 means we are looking for the first start marker
                             Else
                                 ' check for start marker, & ensure wire packet does't extend past end of block
-                                If (startM + prevstartM) >= inBufferIdx Then
+                                If (startM + prevstartm) >= inBufferIdx Then
                                     Exit While
                                 End If
-                                If inbuffer(startM + prevstartM) = &HEE Then
+                                If inbuffer(startM + prevstartm) = &HEE Then
                                     sawStartM = 1
-                                    startM += prevstartM
+                                    startM += prevstartm
                                 Else
                                     startM += 1
                                     If startM = inBufferIdx Then

@@ -130,8 +130,7 @@ Partial Public Class Channels
         Dim n As Integer
         Dim v As Integer
         Dim n1 As Integer
-        ' Doact is the same field as doAct, because VB names are case-insensitive.
-        Doact = False
+        doAct = False
         Try
             With main.mf
                 ' WM_SETREDRAW 0 suspends painting while the panel is rebuilt. The call at the end
@@ -139,7 +138,7 @@ Partial Public Class Channels
                 SendMessage(.dchP.Handle, WM_SETREDRAW, 0, 0)
                 If haveNewNames Then
                     .ChannelL.Items.Clear()
-                    For Each bname In main.d.Name
+                    For Each bname In main.d.name
                         .ChannelL.Items.Add(bname)
                     Next
                 End If
@@ -160,20 +159,20 @@ Partial Public Class Channels
                         col = editIdx(ecol)
                         xpos = 7 'start at x pos
                         If main.d.editMode(col) = 0 Then
-                            Me.cfgCtrl(New Label, "N", main.d.Name(col), ecol, xpos, ypos, 40, g, "")
+                            Me.cfgCtrl(New Label, "N", main.d.name(col), ecol, xpos, ypos, 40, g, "")
                             t = cfgCtrl(New TextBox, "T", main.d.editValue(col), ecol, xpos, ypos, 40, g, _
-                              "Type a value to send to:" + main.d.Name(col))
+                              "Type a value to send to:" + main.d.name(col))
                             Me.editObject(ecol) = t
                             cfgCtrl(New Button, "E", "Send", ecol, xpos, ypos, 60, g, "Click to send the value")
 
                         ElseIf main.d.editMode(col) = 2 Then
-                            b = cfgCtrl(New CheckBox, "C", main.d.Name(col), ecol, xpos, ypos, 80, g, "Click to send a 1(checked) or 0(unchecked) to:" + main.d.Name(col))
+                            b = cfgCtrl(New CheckBox, "C", main.d.name(col), ecol, xpos, ypos, 80, g, "Click to send a 1(checked) or 0(unchecked) to:" + main.d.name(col))
                             Me.editObject(ecol) = b
                             AddHandler b.CheckStateChanged, AddressOf ChManipulate_Click
                         Else
-                            Me.cfgCtrl(New Label, "N", main.d.Name(col), ecol, xpos, ypos, 40, g, "")
+                            Me.cfgCtrl(New Label, "N", main.d.name(col), ecol, xpos, ypos, 40, g, "")
                             ScrollBar = Me.cfgCtrl(New HScrollBar, "S", "", ecol, xpos, ypos, 99, g, _
-                                                         (String.Format("Drag to send a value between {0} and {1} to:{2}", main.d.editMin(col), main.d.editMax(col), main.d.Name(col))))
+                                                         (String.Format("Drag to send a value between {0} and {1} to:{2}", main.d.editMin(col), main.d.editMax(col), main.d.name(col))))
                             Me.editObject(ecol) = ScrollBar
                             ScrollBar.Minimum = main.d.editMin(col)
                             ' A scroll bar's drag range ends at Maximum − LargeChange + 1, so
@@ -200,7 +199,7 @@ Partial Public Class Channels
                     ypos = 17
                     For tcol = 0 To numTrigger - 1
                         col = triggerIdx(tcol)
-                        Me.cfgCtrl(New Label, "N", main.d.Name(triggerIdx(tcol)), tcol, 7, ypos, 40, g, "")
+                        Me.cfgCtrl(New Label, "N", main.d.name(triggerIdx(tcol)), tcol, 7, ypos, 40, g, "")
                         xpos = 47
                         'bit trigger section
                         If main.d.triggerMode(col) = 0 Then
@@ -297,7 +296,7 @@ Partial Public Class Channels
         SendMessage(main.mf.dchP.Handle, WM_SETREDRAW, 1, 0)
         main.mf.dchP.Refresh()
 
-        Doact = True
+        doAct = True
     End Sub
 
     Sub ChManipulate_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -311,7 +310,7 @@ Partial Public Class Channels
         Dim c As Object
         Dim combo As ComboBox
         Dim o As Boolean = True
-        If Me.Doact = False Then Return
+        If Me.doAct = False Then Return
         Try
             b = sender
             '***find the number after the command letter---
@@ -762,7 +761,7 @@ Partial Public Class Channels
             '****additional lines for channel number and data for each ****
             For ch2 = 0 To main.dch.numView - 1
                 ch = main.dch.viewIdx(ch2)
-                data(1).Append("," + main.d.Name(ch))
+                data(1).Append("," + main.d.name(ch))
                 data(2).Append("," + CStr(main.d.cntOffset(ch)))
                 data(3).Append("," + CStr(main.d.cntPfull(ch)))
                 data(4).Append("," + CStr(main.d.acMode(ch)))
@@ -1134,7 +1133,7 @@ Partial Public Class Channels
                         ' m is the index of the last ordinary character, and values after a
                         ' command are consumed by processVals. For "temp#0.100+", m is 3 and the
                         ' name is "temp"; the scroll bar gets value 0 and range 0 to 100.
-                        d.Name(i) = parms(i).substring(0, m + 1)
+                        d.name(i) = parms(i).substring(0, m + 1)
                     Catch ex As Exception
                         e = "Problem with channel" + parms(i) + ex.ToString
                         Return e
@@ -1147,15 +1146,15 @@ Partial Public Class Channels
         End Try
         sb = New System.Text.StringBuilder("ui cfg- Viewing:")
         For i = 0 To numView - 1
-            sb.Append(d.Name(viewIdx(i)) + ", ")
+            sb.Append(d.name(viewIdx(i)) + ", ")
         Next
         sb.Append("Editing:")
         For i = 0 To numEdit - 1
-            sb.Append(String.Format("{0}-Mode{1}={2}, ", d.Name(editIdx(i)), d.editMode(editIdx(i)), d.editValue(editIdx(i))))
+            sb.Append(String.Format("{0}-Mode{1}={2}, ", d.name(editIdx(i)), d.editMode(editIdx(i)), d.editValue(editIdx(i))))
         Next
         sb.Append("Triggering:")
         For i = 0 To numTrigger - 1
-            sb.Append(d.Name(triggerIdx(i)) + " ")
+            sb.Append(d.name(triggerIdx(i)) + " ")
         Next
         d.changePacketSize(bc)
 
