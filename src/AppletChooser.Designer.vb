@@ -21,9 +21,9 @@ Partial Class AppletChooser
     Private Sub InitializeComponent()
         Me.Button1 = New System.Windows.Forms.Button
         Me.LV = New System.Windows.Forms.ListView
-        Me.Name = New System.Windows.Forms.ColumnHeader
+        Me.NameColumn = New System.Windows.Forms.ColumnHeader
         Me.MDate = New System.Windows.Forms.ColumnHeader
-        Me.Size = New System.Windows.Forms.ColumnHeader
+        Me.SizeColumn = New System.Windows.Forms.ColumnHeader
         Me.Label1 = New System.Windows.Forms.Label
         Me.dirT = New System.Windows.Forms.TextBox
         Me.PreviewT = New System.Windows.Forms.TextBox
@@ -45,7 +45,7 @@ Partial Class AppletChooser
         '
         'LV
         '
-        Me.LV.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.Name, Me.MDate, Me.Size})
+        Me.LV.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.NameColumn, Me.MDate, Me.SizeColumn})
         Me.LV.HideSelection = False
         Me.LV.Location = New System.Drawing.Point(9, 31)
         Me.LV.MultiSelect = False
@@ -55,19 +55,19 @@ Partial Class AppletChooser
         Me.LV.UseCompatibleStateImageBehavior = False
         Me.LV.View = System.Windows.Forms.View.Details
         '
-        'Name
+        'NameColumn
         '
-        Me.Name.Text = "Name"
-        Me.Name.Width = 135
+        Me.NameColumn.Text = "Name"
+        Me.NameColumn.Width = 135
         '
         'MDate
         '
         Me.MDate.Text = "Date Modified"
         Me.MDate.Width = 119
         '
-        'Size
+        'SizeColumn
         '
-        Me.Size.Text = "Size"
+        Me.SizeColumn.Text = "Size"
         '
         'Label1
         '
@@ -169,8 +169,8 @@ Partial Class AppletChooser
     End Sub
     Friend WithEvents Button1 As System.Windows.Forms.Button
     Friend WithEvents LV As System.Windows.Forms.ListView
-    Friend WithEvents Name As System.Windows.Forms.ColumnHeader
-    Friend WithEvents Size As System.Windows.Forms.ColumnHeader
+    Friend WithEvents NameColumn As System.Windows.Forms.ColumnHeader
+    Friend WithEvents SizeColumn As System.Windows.Forms.ColumnHeader
     Friend WithEvents MDate As System.Windows.Forms.ColumnHeader
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents dirT As System.Windows.Forms.TextBox

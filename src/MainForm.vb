@@ -295,30 +295,30 @@ Public Class MainForm
     End Sub
 
     Private Sub SaveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveToolStripMenuItem.Click
-        Dim OpenFileDialog1 As New System.Windows.Forms.SaveFileDialog
-        OpenFileDialog1.Filter = "Picture(*.GIF)|*.GIF|Comma Separated Values(*.CSV)|*.CSV|Wave Files (*.WAV)|*.WAV"
+        Dim SaveFileDialog1 As New System.Windows.Forms.SaveFileDialog
+        SaveFileDialog1.Filter = "Picture(*.GIF)|*.GIF|Comma Separated Values(*.CSV)|*.CSV|Wave Files (*.WAV)|*.WAV"
         inmsg = True
-        If (OpenFileDialog1.ShowDialog(Me) = Windows.Forms.DialogResult.OK) Then
+        If (SaveFileDialog1.ShowDialog(Me) = Windows.Forms.DialogResult.OK) Then
             Try
                 Me.Cursor = Cursors.WaitCursor
-                Dim ext As String = OpenFileDialog1.FileName.Substring(OpenFileDialog1.FileName.Length - 3).ToLower
+                Dim ext As String = SaveFileDialog1.FileName.Substring(SaveFileDialog1.FileName.Length - 3).ToLower
                 If ext = "wav" Then
-                    dch.SaveWAV(OpenFileDialog1.FileName)
+                    dch.SaveWAV(SaveFileDialog1.FileName)
                 ElseIf ext = "gif" Then
-                    gr.makePic().Save(OpenFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Gif)
+                    gr.makePic().Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Gif)
                 ElseIf ext = "csv" Then
-                    dch.savecsv(OpenFileDialog1.FileName)
+                    dch.savecsv(SaveFileDialog1.FileName)
                 Else
-                    Tracer("bad filename " & OpenFileDialog1.FileName, 0)
+                    Tracer("bad filename " & SaveFileDialog1.FileName, 0)
                 End If
 
                 Me.Cursor = Cursors.Arrow
-                Tracer(OpenFileDialog1.FileName, 0)
+                Tracer(SaveFileDialog1.FileName, 0)
             Catch
-                Tracer("problem saving " & OpenFileDialog1.FileName, 0)
+                Tracer("problem saving " & SaveFileDialog1.FileName, 0)
             End Try
         End If
-        OpenFileDialog1.Dispose()
+        SaveFileDialog1.Dispose()
     End Sub
 
     Private Sub CopyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click

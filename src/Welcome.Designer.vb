@@ -24,7 +24,7 @@ Partial Class Welcome
         Me.LoadB = New System.Windows.Forms.Button
         Me.Label2 = New System.Windows.Forms.Label
         Me.sgc = New System.Windows.Forms.CheckBox
-        Me.Name = New System.Windows.Forms.ColumnHeader
+        Me.NameColumn = New System.Windows.Forms.ColumnHeader
         Me.LV = New System.Windows.Forms.ListView
         Me.Description = New System.Windows.Forms.ColumnHeader
         Me.greeting = New System.Windows.Forms.Label
@@ -76,14 +76,14 @@ Partial Class Welcome
         Me.sgc.Text = "Show Welcome Screen Next Time"
         Me.sgc.UseVisualStyleBackColor = True
         '
-        'Name
+        'NameColumn
         '
-        Me.Name.Text = "Name"
-        Me.Name.Width = 135
+        Me.NameColumn.Text = "Name"
+        Me.NameColumn.Width = 135
         '
         'LV
         '
-        Me.LV.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.Name, Me.Description})
+        Me.LV.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.NameColumn, Me.Description})
         Me.LV.HideSelection = False
         Me.LV.Location = New System.Drawing.Point(12, 128)
         Me.LV.MultiSelect = False
@@ -198,7 +198,7 @@ Partial Class Welcome
     Friend WithEvents LoadB As System.Windows.Forms.Button
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents sgc As System.Windows.Forms.CheckBox
-    Friend WithEvents Name As System.Windows.Forms.ColumnHeader
+    Friend WithEvents NameColumn As System.Windows.Forms.ColumnHeader
     Friend WithEvents LV As System.Windows.Forms.ListView
     Friend WithEvents Description As System.Windows.Forms.ColumnHeader
     Friend WithEvents greeting As System.Windows.Forms.Label

@@ -567,7 +567,7 @@ Partial Public Class Channels
         Dim bidx As Integer
         Dim nchan As Integer
         Dim len As Double
-        Dim usebyte As Boolean
+        Dim read16 As Boolean
         Dim bc As Integer
         Dim cfg As String
         d.clear()
@@ -576,7 +576,7 @@ Partial Public Class Channels
             len = (CShort(tFile.Channels * tFile.BitsPerSample)) / 8
             len = tFile.Length / (CDbl(tFile.SamplingFrequency) * len)
             ' True only for 16-bit files.
-            usebyte = (tFile.BitsPerSample = 16)
+            read16 = (tFile.BitsPerSample = 16)
             nchan = tFile.Channels
 
             cfg = CStr(getCfg(fileName))
@@ -601,7 +601,7 @@ Partial Public Class Channels
 
                 bc = 0
                 For chi = 0 To (nchan - 1)
-                    Me.bytesToNum(byts, bc, bidx, chi, usebyte)
+                    Me.bytesToNum(byts, bc, bidx, chi, read16)
                 Next
             Next
             Tracer(String.Format("Read {0}", i), 0)

@@ -276,12 +276,12 @@ Public Class data
         ' This converts a drag in pixels to scroll bytes. With 10 packets per pixel, a 5 pixel
         ' drag and packetLen 8, the move is 400 bytes.
         Dim pg As Single = cPacketInc / cConv * px * d.packetLen
-        Dim pmin = mf.TimeScroll
+        Dim ts = mf.TimeScroll
         Dim Nv As Integer = stVal - pg
         ' A move that would leave the scroll range is dropped, not clamped.
-        If Nv < pmin.Minimum Or Nv > pmin.Maximum Then Exit Sub
-        pmin.Value = Nv
-        scrollToMid(pmin.Value)
+        If Nv < ts.Minimum Or Nv > ts.Maximum Then Exit Sub
+        ts.Value = Nv
+        scrollToMid(ts.Value)
     End Sub
     Public Sub setupScroll()
         Dim ts = mf.TimeScroll

@@ -156,16 +156,16 @@ Public Class Graph
     Sub LSALabel(ByRef g As Graphics, ByVal max As Integer, ByVal n As Integer, ByVal top As Integer, ByVal h As Single)
         Dim ch As Object = dch.viewIdx(n)
         If dch.numView = 0 OrElse d.numBitNames(ch) = 0 Then
-            Dim brush As New Font("Arial", 8)
+            Dim lfont As New Font("Arial", 8)
             For j As Integer = 0 To Math.Min(31, max)
                 ' Labels are centred on each lane's low line, top+2*j*h, the same y that mkpt uses
                 ' for state 0.
-                g.DrawString(j, brush, Brushes.Black, Me.rt, top - brush.Height / 2 + 2 * j * h)
+                g.DrawString(j, lfont, Brushes.Black, Me.rt, top - lfont.Height / 2 + 2 * j * h)
             Next
         Else
-            Dim brush As New Font("Arial", 7)
+            Dim lfont As New Font("Arial", 7)
             For j As Integer = 0 To Math.Min(d.numBitNames(ch) - 1, max)
-                g.DrawString(d.mapBitNames(ch, j) & d.bitName(ch, j), brush, Brushes.Black, Me.rt, top - brush.Height / 2 + 2 * j * h)
+                g.DrawString(d.mapBitNames(ch, j) & d.bitName(ch, j), lfont, Brushes.Black, Me.rt, top - lfont.Height / 2 + 2 * j * h)
             Next
         End If
     End Sub
@@ -403,8 +403,8 @@ Public Class Graph
             g.DrawString(String.Format("Cursor={0}s", _
                       xtoSec((d.cPacketMid / d.CPacketsPerPixel) + (numpts / 2) - numpts + showV)), text_base, Brushes.Black, lx, hcur)
             If doGraph Then
-                For g8x As Integer = 0 To dch.numView - 1
-                    drawLegend(g, g8x)
+                For m As Integer = 0 To dch.numView - 1
+                    drawLegend(g, m)
                 Next
             End If
             ' Three offset rectangles make a 3 px frame, and the -3 keeps the outermost one inside
@@ -655,7 +655,7 @@ Public Class Graph
         Dim cl, w As Integer 'left coordinate of the base buttons, width of button
         Dim di As Integer
         Dim m As Integer 'display index and view index
-        Dim tips = False
+        Dim tipShown As Boolean = False
         ' This is reset on every call so the hover highlight clears when the mouse is not on a
         ' button.
         cursorRow = -1
@@ -665,15 +665,15 @@ Public Class Graph
                 ' Header bands are 14 px tall, the same step as the header rows drawn in graph. di
                 ' is still 0 here, and these tip codes do not use it.
                 If my < 17 Then
-                    tips = showtip(-4, mx, my, di, 0)
+                    tipShown = showtip(-4, mx, my, di, 0)
                 ElseIf my < 31 Then
-                    tips = showtip(-5, mx, my, di, 0)
+                    tipShown = showtip(-5, mx, my, di, 0)
                 ElseIf my < 45 Then
-                    tips = showtip(-6, mx, my, di, 0)
+                    tipShown = showtip(-6, mx, my, di, 0)
                 ElseIf my < 59 Then
-                    tips = showtip(-7, mx, my, di, 0)
+                    tipShown = showtip(-7, mx, my, di, 0)
                 ElseIf my < 73 Then
-                    tips = showtip(-8, mx, my, di, 0)
+                    tipShown = showtip(-8, mx, my, di, 0)
                 End If
             End If
             For m = 0 To dch.numView - 1
@@ -681,9 +681,9 @@ Public Class Graph
                 If my >= txttop(m) And my <= txttop(m) + cht Then 'text of the channel
                     If click = 2 AndAlso mx > Me.lx And mx < Me.dx Then
                         If LSA Then
-                            tips = showtip(-1, mx, my, di, m)
+                            tipShown = showtip(-1, mx, my, di, m)
                         Else
-                            tips = showtip(-2, mx, my, di, m)
+                            tipShown = showtip(-2, mx, my, di, m)
                         End If
                     End If
                     For c As Integer = 0 To 3 'check if on base buttons, same for all
@@ -697,13 +697,13 @@ Public Class Graph
                                 processClick()
                             End If
                             If click = 2 Then
-                                tips = showtip(cursorCol, mx, my, di, m)
+                                tipShown = showtip(cursorCol, mx, my, di, m)
                             End If
                         End If
                     Next c
                 ElseIf Not LSA AndAlso my >= txttop(m) + cht And my <= txttop(m) + 2 * cht Then 'text +14 of the channel
                     If click = 2 AndAlso mx > Me.lx And mx < Me.dx Then
-                        tips = showtip(-3, mx, my, di, m)
+                        tipShown = showtip(-3, mx, my, di, m)
                     End If
                     For c As Integer = 0 To 3 'check if on base buttons, same for all
                         cl = Me.dx + c * 20
@@ -713,7 +713,7 @@ Public Class Graph
                                 processClick()
                             End If
                             If click = 2 Then
-                                tips = showtip(cursorCol, mx, my, di, m)
+                                tipShown = showtip(cursorCol, mx, my, di, m)
                             End If
                         End If
                     Next c
@@ -721,8 +721,8 @@ Public Class Graph
             Next 'm
         End If
         ' The tooltip stays active only while something under the mouse produced a tip.
-        mf.ToolTip.Active = tips
-        Return tips
+        mf.ToolTip.Active = tipShown
+        Return tipShown
     End Function
 
 End Class
