@@ -84,11 +84,10 @@ Public Class AppletChooser
     End Sub
 
     Private Sub LV_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LV.SelectedIndexChanged
-        Dim l As Object = LV.SelectedItems
         ' MultiSelect is off, so a count other than 1 means nothing is selected, and fname is
         ' cleared.
-        If (l.count = 1) Then
-            fname = l(0).text
+        If LV.SelectedItems.Count = 1 Then
+            fname = LV.SelectedItems(0).Text
             ' set file here, read it in and dislay it
             Dim fn As String = dir & "\" & fname & ".spin"
             Dim sr As StreamReader = Nothing
@@ -120,7 +119,6 @@ Public Class AppletChooser
         Try
             Dim command As String
             command = dir & "\" & fname & ".spin"
-            command = String.Format("{0}", command)
             ' Opens the .spin file with whatever program Windows associates with it.
             Process.Start(command)
         Catch

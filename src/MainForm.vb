@@ -69,7 +69,7 @@ Public Class MainForm
     ''' Returns True on a match; returns False on no match or on any exception.
     ''' </summary>
     Public Function setTimeScale(ByVal v1 As String)
-        Dim i As Object = 0
+        Dim i As Integer = 0
         Try
             Dim s = v1.Replace("u", "µ") 'This code now works if you type micro as u or µ
             s = s.Replace(" ", "")
@@ -95,7 +95,7 @@ Public Class MainForm
     ''' every entry, i equals the count, the assignment throws, and index 0 is used.
     ''' </summary>
     Public Sub setTimeScale(ByVal v As Single)
-        Dim i As Object = 0
+        Dim i As Integer = 0
         Try
             Dim dv As Single
             For Each t As Single In gr.timediv
@@ -397,11 +397,9 @@ Public Class MainForm
     ''' One-shot: the hint is processed once per rest, in legend mode 2.
     ''' </summary>
     Private Sub Hover_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Hover.Tick
-        Dim TestPoint = Nothing, p2 = Nothing
-        TestPoint = New Point(Cursor.Position.X, Cursor.Position.Y)
-        p2 = Pic.PointToClient(TestPoint)
+        Dim p2 As Point = Pic.PointToClient(Cursor.Position)
         If My.Settings.showHints Then
-            gr.processLegend(p2.x, p2.y, 0, 2)
+            gr.processLegend(p2.X, p2.Y, 0, 2)
         End If
         Hover.Enabled = False
 

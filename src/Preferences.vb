@@ -42,7 +42,7 @@ Public Class Preferences
             main.pio.stopIO()
             ' Counting starts at 1 because index 0 holds "Auto". If no port matches, "Auto" stays
             ' selected.
-            Dim i As Object = 1
+            Dim i As Integer = 1
             comL.Items.Clear()
             comL.Items.Add("Auto")
             comL.SelectedIndex = 0

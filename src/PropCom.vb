@@ -162,7 +162,7 @@ Public Class PropCom
                                             ' copy from 2nd long skipping 1st T
                                             Array.ConstrainedCopy(inbuffer, bidx + 4, d.fastBuffer, 4, d.framesize * 4 - 4)
                                             ' STRIP OUT TRIGGER BIT
-                                            Dim myValue As Object = BitConverter.ToInt32(d.fastBuffer, 4)
+                                            Dim myValue As Integer = BitConverter.ToInt32(d.fastBuffer, 4)
                                             ' The frame's second long loses its d.triggerMask bits
                                             ' and gains its d.triggerValue bits, then becomes
                                             ' fastBuffer's first long.
@@ -587,8 +587,7 @@ Public Class PropCom
     ''' first. For &amp;H12345678, bp+3 gets &amp;H12 and bp gets &amp;H78 last.
     ''' </summary>
     Sub doSendInt(ByVal bp As Byte, ByVal sI As Integer)
-        Dim data(4) As Byte
-        data = BitConverter.GetBytes(sI)
+        Dim data() As Byte = BitConverter.GetBytes(sI)
         doSend(bp + 3, data(3))
         doSend(bp + 2, data(2))
         doSend(bp + 1, data(1))

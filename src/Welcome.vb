@@ -76,11 +76,10 @@ Public Class Welcome
     End Sub
 
     Private Sub LV_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LV.SelectedIndexChanged
-        Dim SI As Object = LV.SelectedItems
-        If SI.count = 1 Then
+        If LV.SelectedItems.Count = 1 Then
             ' fname holds the base name without extension, and is later used to build the .spin
             ' path.
-            fname = SI(0).text
+            fname = LV.SelectedItems(0).Text
         Else
             fname = ""
         End If

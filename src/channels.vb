@@ -1179,7 +1179,7 @@ Partial Public Class Channels
                 ' Entries are positional. 0 is Title, 1 is LSA, 2 is Viewing and 3 is Editing;
                 ' then come numView view rows, followed by edit rows. With numView 2, positions 4
                 ' and 5 fill viewIdx and position 6 onward fill editIdx from 0.
-                Dim s As Object = i - 4 - Me.numView
+                Dim s As Integer = i - 4 - Me.numView
                 Select Case i 'process general part of config
                     Case 0
                         gr.title = a(1)

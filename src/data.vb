@@ -107,7 +107,7 @@ Public Class data
     Private Sub doBitNameMap(ByVal spec As String, ByVal n As Integer)
         ' Specs shorter than 2 characters are ignored.
         If Len(spec) < 2 Then Exit Sub
-        Dim x As Object
+        Dim x As Integer
         x = numBitNames(n)
         ' Val reads the leading digits as the bit number. The name follows one digit, or two if
         ' the second character is also a digit.
@@ -357,7 +357,7 @@ Public Class data
         Return cPacketGraphIdx / cConv - 2
     End Function
     Public Sub processFileCfg(ByVal a() As String, ByVal i As Integer)
-        Dim x As Object
+        Dim x As Integer
         fileMode = True
         Try
 

@@ -66,7 +66,7 @@ Public Class Graph
     Function makePic()
         Dim p
         Dim g As Graphics
-        Dim bmap As Object = New Bitmap(dx, Me.ph)
+        Dim bmap As New Bitmap(dx, Me.ph)
         takePic = True
         p = pw
         ' Border rectangles are sized from pw, so pw is set to the image width while drawing and
@@ -154,7 +154,7 @@ Public Class Graph
     End Sub
 
     Sub LSALabel(ByRef g As Graphics, ByVal max As Integer, ByVal n As Integer, ByVal top As Integer, ByVal h As Single)
-        Dim ch As Object = dch.viewIdx(n)
+        Dim ch As Integer = dch.viewIdx(n)
         If dch.numView = 0 OrElse d.numBitNames(ch) = 0 Then
             Dim lfont As New Font("Arial", 8)
             For j As Integer = 0 To Math.Min(31, max)
