@@ -3,8 +3,7 @@ Imports System.Reflection
 Imports System.Threading
 
 ''' <summary>
-''' The jobs that talk to the board, through PropCom and Channels against the board stand-in
-''' (issue 4).
+''' The jobs that talk to the board, through PropCom and Channels against the board stand-in.
 ''' </summary>
 Public Class BoardTests
     Implements IDisposable

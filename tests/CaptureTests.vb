@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>Saving and loading captures: CSV, WAV with its stored layout, GIF (issue 3).</summary>
+''' <summary>Saving and loading captures: CSV, WAV with its stored layout, GIF.</summary>
 Public Class CaptureTests
     Dim dir As String = Path.Combine(Path.GetTempPath(), "capture-tests")
 

@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>Preferences, the configuration string tool, Welcome, New, Properties, channel buttons (issue 5).</summary>
+''' <summary>Preferences, the configuration string tool, Welcome, New, Properties, channel buttons.</summary>
 Public Class DialogTests
     Implements IDisposable
 

@@ -1,4 +1,4 @@
-''' <summary>The main window at start, the timescale and the graph's layout (issue 2).</summary>
+''' <summary>The main window at start, the timescale and the graph's layout.</summary>
 Public Class MainWindowTests
     <Fact>
     Public Sub StartsWithTheTimescaleListAndStepsIt()
