@@ -573,13 +573,13 @@ Partial Public Class Channels
         d.clear()
         Try
             tFile = New WaveStreamReader(fileName)
-            len = (CShort(tFile.Channels * tFile.BitsPerSample)) / 8
-            len = tFile.Length / (CDbl(tFile.SamplingFrequency) * len)
+            len = tFile.Channels * tFile.BitsPerSample / 8
+            len = tFile.Length / (tFile.SamplingFrequency * len)
             ' True only for 16-bit files.
             read16 = (tFile.BitsPerSample = 16)
             nchan = tFile.Channels
 
-            cfg = CStr(getCfg(fileName))
+            cfg = getCfg(fileName)
             If String.IsNullOrEmpty(cfg) Then
                 ' Used when the file carries no stored config. For 2 channels at 44100, Baud is
                 ' 1764000 and Packet is 8.
@@ -836,7 +836,7 @@ Partial Public Class Channels
             Tracer(String.Format("Wrote {0}", si), 0)
             ' Stores the getP layout in the file's Comments summary property, which getCfg reads
             ' back in OpenWAV. A failure here is only traced.
-            setCfg(fileName, CStr(mf.getP))
+            setCfg(fileName, mf.getP)
             tFile.Dispose()
             Return
 
