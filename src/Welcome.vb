@@ -40,9 +40,9 @@ Public Class Welcome
                     End If
 
                 End Try
-                Dim xx As ListViewItem = New ListViewItem(name, 0)
-                xx.SubItems.Add(desc)
-                LV.Items.Add(xx)
+                Dim item As ListViewItem = New ListViewItem(name, 0)
+                item.SubItems.Add(desc)
+                LV.Items.Add(item)
             Next
         Catch
         End Try

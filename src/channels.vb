@@ -305,7 +305,7 @@ Partial Public Class Channels
         Dim s As String
         Dim col As Integer
         Dim ac As Integer
-        Dim abc As Control
+        Dim ctrl As Control
         Dim i As Integer
         Dim c As Object
         Dim combo As ComboBox
@@ -357,10 +357,10 @@ Partial Public Class Channels
 
                 Case "E"
                     '********actual manipulation********************
-                    For Each abc In b.Parent.Controls
-                        s = abc.Name
+                    For Each ctrl In b.Parent.Controls
+                        s = ctrl.Name
                         If s.Chars(0) = "T" AndAlso Val(s.Chars(1)) = ac Then
-                            d.editValue(col) = pio.send(DirectCast(abc, TextBox).Text, col)
+                            d.editValue(col) = pio.send(DirectCast(ctrl, TextBox).Text, col)
                         End If
                     Next
                     Me.updateUIVals()
